@@ -126,6 +126,10 @@ Partial Public Class Form1
         End If
     End Sub
 
+    Private Sub mnuExit_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuExit.Click
+        Me.Close()
+    End Sub
+
     Private Sub mnuLoadMessages_Click_1(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuLoadMessages.Click
         Dim strline As String
         Dim x As Integer
