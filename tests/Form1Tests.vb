@@ -114,17 +114,17 @@ Public Class Form1Tests
     <Fact>
     Public Sub SearchStepsThroughTheMatchesUntilTheEnd()
         LoadRows(6, "Message 0", "Join the party", "Message 2", "Party is over")
-        Answer(Typing("PARTY"))
+        Answer(Entering("PARTY", "OK"))
         form.cmdSearch.PerformClick()
         Assert.Equal({"1", "Join the party"}, {form.txtID.Text, form.txtMessage.Text})
-        Answer(Typing(Nothing))
+        Answer(Entering(Nothing, "OK"))
         form.cmdSearch.PerformClick()
         Assert.Equal({"3", "Party is over"}, {form.txtID.Text, form.txtMessage.Text})
-        Answer(Typing(Nothing))
+        Answer(Entering(Nothing, "OK"))
         form.cmdSearch.PerformClick()
         Assert.Equal({3}, form.lstMessages.SelectedIndices.Cast(Of Integer))
         form.lstMessages.Items(5).Selected = True
-        Answer(Typing(Nothing), AddressOf Acknowledge)
+        Answer(Entering(Nothing, "OK"), AddressOf Acknowledge)
         form.cmdSearch.PerformClick()
         Assert.Equal("Reached end of Messages", said)
     End Sub
@@ -134,10 +134,10 @@ Public Class Form1Tests
         LoadRows(3)
         Dim template As String = Path.Combine(Application.StartupPath, "saved.laucs")
         File.Delete(template)
-        Answer(ChooseFile(template, "Save"))
+        Answer(Entering(template, "Save"))
         form.mnuSaveTemplate.PerformClick()
         Assert.Equal({"<root>", vbTab & "<message ID=""0"" Color=""" & Colour(0) & """ />", vbTab & "<message ID=""1"" Color=""" & Colour(1) & """ />", vbTab & "<message ID=""2"" Color=""" & Colour(2) & """ />", "</root>"}, File.ReadAllLines(template))
-        Answer(Sub(dialog) Press(dialog, "Cancel"), AddressOf Acknowledge)
+        Answer(Entering(Nothing, "Cancel"), AddressOf Acknowledge)
         form.mnuSaveTemplate.PerformClick()
         Assert.Equal("Please enter a valid filename", said)
     End Sub
@@ -147,14 +147,14 @@ Public Class Form1Tests
         LoadRows(3)
         Dim template As String = Path.Combine(Application.StartupPath, "opened.laucs")
         File.Delete(template)
-        Answer(ChooseFile(template, "Save"))
+        Answer(Entering(template, "Save"))
         form.mnuSaveTemplate.PerformClick()
         For i As Integer = 0 To 2
             form.lstMessages.Items(i).Selected = True
             form.txtColour.Text = "FFFFFF"
             form.cmdSave.PerformClick()
         Next
-        Answer(ChooseFile(template, "Open"))
+        Answer(Entering(template, "Open"))
         form.mnuOpenTemplate.PerformClick()
         For i As Integer = 0 To 2
             Assert.Equal({CStr(i), "Message " & i, Colour(i), Colour(i)}, Shown(i))
@@ -209,17 +209,11 @@ Public Class Form1Tests
         Press(box, "OK")
     End Sub
 
-    ' Types text, if any, into the search box, else keeps what it offers, and presses OK.
-    Private Function Typing(ByVal text As String) As Action(Of Form)
-        Return Sub(box)
-                   If text IsNot Nothing Then box.Controls.OfType(Of TextBox)().First().Text = text
-                   Press(box, "OK")
-               End Sub
-    End Function
-
-    Private Function ChooseFile(ByVal fileName As String, ByVal button As String) As Action(Of Form)
+    ' Types text, if any, into the dialog's text field (the search text, the file name) and presses
+    ' the button.
+    Private Function Entering(ByVal text As String, ByVal button As String) As Action(Of Form)
         Return Sub(dialog)
-                   dialog.Controls.OfType(Of ComboBox)().First(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown).Text = fileName
+                   If text IsNot Nothing Then dialog.Controls.Cast(Of Control)().First(Function(c) TypeOf c Is TextBox OrElse TypeOf c Is ComboBox AndAlso CType(c, ComboBox).DropDownStyle = ComboBoxStyle.DropDown).Text = text
                    Press(dialog, button)
                End Sub
     End Function
