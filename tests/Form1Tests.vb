@@ -132,10 +132,7 @@ Public Class Form1Tests
     <Fact>
     Public Sub SaveTemplateWritesEachRowsColourOrAsksForAName()
         LoadRows(3)
-        Dim template As String = Path.Combine(Application.StartupPath, "saved.laucs")
-        File.Delete(template)
-        Answer(Entering(template, "Save"))
-        form.mnuSaveTemplate.PerformClick()
+        Dim template As String = SaveTemplate("saved.laucs")
         Assert.Equal({"<root>", vbTab & "<message ID=""0"" Color=""" & Colour(0) & """ />", vbTab & "<message ID=""1"" Color=""" & Colour(1) & """ />", vbTab & "<message ID=""2"" Color=""" & Colour(2) & """ />", "</root>"}, File.ReadAllLines(template))
         Answer(Entering(Nothing, "Cancel"), AddressOf Acknowledge)
         form.mnuSaveTemplate.PerformClick()
@@ -145,10 +142,7 @@ Public Class Form1Tests
     <Fact>
     Public Sub OpenTemplatePutsItsColoursBackOnTheRows()
         LoadRows(3)
-        Dim template As String = Path.Combine(Application.StartupPath, "opened.laucs")
-        File.Delete(template)
-        Answer(Entering(template, "Save"))
-        form.mnuSaveTemplate.PerformClick()
+        Dim template As String = SaveTemplate("opened.laucs")
         For i As Integer = 0 To 2
             form.lstMessages.Items(i).Selected = True
             form.txtColour.Text = "FFFFFF"
@@ -189,6 +183,15 @@ Public Class Form1Tests
         Process.Start(Application.StartupPath & "/l2encdec.exe", "-h 413 dec-systemmsg-e.dat systemmsg-e.dat").WaitForExit()
         form.mnuLoadMessages.PerformClick()
     End Sub
+
+    ' Saves the rows' colours with File > Save > Template under a new file name in the program's folder.
+    Private Function SaveTemplate(ByVal fileName As String) As String
+        Dim template As String = Path.Combine(Application.StartupPath, fileName)
+        File.Delete(template)
+        Answer(Entering(template, "Save"))
+        form.mnuSaveTemplate.PerformClick()
+        Return template
+    End Function
 
     ' Queues replies to the next dialogs, one a dialog, in the order they open.
     Private Sub Answer(ByVal ParamArray reply() As Action(Of Form))
