@@ -16,9 +16,11 @@ Partial Public Class Form1
 
     ''' <summary>
     ''' MultiSelect is off, so at most one row is selected; the loop keeps the last selected index.
+    ''' When the selection is cleared, the editor keeps the row it shows.
     ''' </summary>
     Private Sub lstMessages_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles lstMessages.SelectedIndexChanged
         Dim x, selected_item
+        If lstMessages.SelectedItems.Count = 0 Then Exit Sub
         For x = 0 To lstMessages.Items.Count - 1 Step 1
             If lstMessages.Items.Item(x).Selected Then
                 selected_item = x
@@ -63,8 +65,9 @@ Partial Public Class Form1
     End Sub
 
     Private Sub cmdSave_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdSave.Click
-        ' An empty ID means no row has been loaded into the editor yet.
-        If txtID.Text = "" Then
+        ' An empty ID means no row has been loaded into the editor yet, and with no row selected
+        ' there is no row to write to.
+        If txtID.Text = "" Or lstMessages.SelectedItems.Count = 0 Then
             MsgBox("Please select an item to edit before trying to save changes")
         Else
             Dim x, selected_item
@@ -86,7 +89,7 @@ Partial Public Class Form1
 
     Private Sub cmdSearch_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdSearch.Click
         Dim x As Integer
-        Dim selected_item
+        Dim selected_item As Integer = -1
         For x = 0 To lstMessages.Items.Count - 1 Step 1
             If lstMessages.Items.Item(x).Selected Then
                 selected_item = x
@@ -95,12 +98,14 @@ Partial Public Class Form1
         ' The last search text is kept as the default for the next search, so repeated searches
         ' step through the matches.
         lasttext = InputBox("Please enter the text you are looking for", "Search", lasttext)
+        ' A cancelled or empty search would match every row.
+        If lasttext = "" Then Exit Sub
         If selected_item + 1 > count - 1 Then
             MsgBox("Reached end of Messages")
             Exit Sub
         End If
-        ' The search starts at the row after the current selection and stops at the end without
-        ' wrapping. InStr with CompareMethod.Text ignores case.
+        ' The search starts at the row after the current selection (the first row when none is
+        ' selected) and stops at the end without wrapping. InStr with CompareMethod.Text ignores case.
         For x = selected_item + 1 To count - 1 Step 1
             If InStr(lstMessages.Items.Item(x).SubItems().Item(2).Text, lasttext, CompareMethod.Text) Then
                 lstMessages.Items.Item(x).Selected() = True
@@ -244,6 +249,7 @@ Partial Public Class Form1
                     x = x + 1
                 End If
             Loop
+            TxtReader.Close()
         End If
     End Sub
 

@@ -77,6 +77,9 @@ Public Class Form1Tests
         LoadRows(5)
         form.lstMessages.Items(3).Selected = True
         Assert.Equal({"3", Colour(3), "Message 3", "Message 3", Colour(3)}, {form.txtID.Text, form.txtColour.Text, form.txtMessage.Text, form.lblMessage.Text, Rgb(form.lblMessage.ForeColor)})
+        ' Clearing the selection leaves the editor on its row.
+        form.lstMessages.Items(3).Selected = False
+        Assert.Equal({"3", "Message 3"}, {form.txtID.Text, form.txtMessage.Text})
     End Sub
 
     <Fact>
@@ -153,6 +156,8 @@ Public Class Form1Tests
         For i As Integer = 0 To 2
             Assert.Equal({CStr(i), "Message " & i, Colour(i), Colour(i)}, Shown(i))
         Next
+        ' The template is no longer held open.
+        File.Open(template, FileMode.Open, FileAccess.Write, FileShare.None).Close()
     End Sub
 
     ' Row i's colour as RRGGBB: its channels differ, and some are under 16.
