@@ -12,7 +12,7 @@ Partial Public Class Form1
     'Required by the Windows Form Designer
     Private components As System.ComponentModel.IContainer
 
-    Friend WithEvents Button1 As System.Windows.Forms.Button
+    Friend WithEvents cmdColour As System.Windows.Forms.Button
     Friend WithEvents clmID As System.Windows.Forms.ColumnHeader
     Friend WithEvents clmMessage As System.Windows.Forms.ColumnHeader
     Friend WithEvents Label1 As System.Windows.Forms.Label
@@ -59,7 +59,7 @@ Partial Public Class Form1
     <System.Diagnostics.DebuggerStepThrough()> Private Sub InitializeComponent()
         Me.txtColour = New System.Windows.Forms.TextBox
         Me.txtMessage = New System.Windows.Forms.TextBox
-        Me.Button1 = New System.Windows.Forms.Button
+        Me.cmdColour = New System.Windows.Forms.Button
         Me.lstMessages = New System.Windows.Forms.ListView
         Me.clmID = New System.Windows.Forms.ColumnHeader
         Me.clmUnk_0 = New System.Windows.Forms.ColumnHeader
@@ -115,13 +115,13 @@ Partial Public Class Form1
         Me.txtMessage.TabIndex = 2
         Me.txtMessage.Text = ""
         '
-        'Button1
+        'cmdColour
         '
-        Me.Button1.Location = New System.Drawing.Point(480, 32)
-        Me.Button1.Name = "Button1"
-        Me.Button1.Size = New System.Drawing.Size(24, 16)
-        Me.Button1.TabIndex = 3
-        Me.Button1.Text = "..."
+        Me.cmdColour.Location = New System.Drawing.Point(480, 32)
+        Me.cmdColour.Name = "cmdColour"
+        Me.cmdColour.Size = New System.Drawing.Size(24, 16)
+        Me.cmdColour.TabIndex = 3
+        Me.cmdColour.Text = "..."
         '
         'lstMessages
         '
@@ -331,7 +331,7 @@ Partial Public Class Form1
         Me.Controls.Add(Me.Label3)
         Me.Controls.Add(Me.Label1)
         Me.Controls.Add(Me.lstMessages)
-        Me.Controls.Add(Me.Button1)
+        Me.Controls.Add(Me.cmdColour)
         Me.Controls.Add(Me.txtMessage)
         Me.Controls.Add(Me.txtColour)
         Me.Menu = Me.MainMenu1

@@ -37,7 +37,7 @@ Partial Public Class Form1
         lblMessage.ForeColor() = ColorTranslator.FromHtml("#" + txtColour.Text)
     End Sub
 
-    Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
+    Private Sub cmdColour_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdColour.Click
         Dim strRed, strGreen, strBlue As String
         cld.AllowFullOpen = True
         cld.FullOpen = True

@@ -92,7 +92,7 @@ Public Class Form1Tests
                    form.cld.Color = Color.FromArgb(10, 200, 5)
                    Press(dialog, "OK")
                End Sub)
-        form.Button1.PerformClick()
+        form.cmdColour.PerformClick()
         Assert.Equal(Colour(2), Rgb(opened))
         Assert.Equal({"0AC805", "0AC805"}, {form.txtColour.Text, Rgb(form.lblMessage.ForeColor)})
     End Sub
