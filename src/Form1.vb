@@ -135,7 +135,7 @@ Partial Public Class Form1
         Me.Close()
     End Sub
 
-    Private Sub mnuLoadMessages_Click_1(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuLoadMessages.Click
+    Private Sub mnuLoadMessages_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuLoadMessages.Click
         Dim strline As String
         Dim x As Integer
         lstMessages.Items.Clear()
