@@ -158,7 +158,7 @@ Partial Public Class Form1
         tmpProcess.Start()
         tmpProcess.WaitForExit()
         'End of Disassemble
-        Dim ArrstrUNK_12(5000) As String
+        Dim ArrstrLines(5000) As String
         count = 0
         TxtReader = File.OpenText("dis-dec-systemmsg-e.dat")
         strline = TxtReader.ReadLine
@@ -166,13 +166,13 @@ Partial Public Class Form1
         firstline = strline
         Do While TxtReader.Peek <> -1
             strline = TxtReader.ReadLine
-            ArrstrUNK_12(count) = strline
+            ArrstrLines(count) = strline
             count = count + 1
         Loop
         TxtReader.Close()
 
         For x = 0 To count - 1 Step 1
-            strline = ArrstrUNK_12(x)
+            strline = ArrstrLines(x)
             ' Each line has 17 tab-separated fields, 0 to 16, one per list column in the same
             ' order.
             arr = strline.Split(CType(vbTab, Char))
@@ -213,7 +213,6 @@ Partial Public Class Form1
         ' launch File open dialog
         Dim strline, strRGBA, strID As String
         Dim x As Integer
-        Dim ArrstrUNK_12(5000) As String
         Dim TxtReader As StreamReader
         Dim quote1, quote2, quote3, quote4 As Integer
         With OpenFileDialog1
