@@ -1,4 +1,4 @@
-' Each job of Form1 as a user does it, in the program's folder (the runner's, which
+' Form1 used as a user uses it, in the program's folder (the runner's, which
 ' Application.StartupPath names) with the stand-in tools and systemmsg-e.ddf beside it.
 ' Dialogs are answered by a timer that finds them among the open forms.
 Public Class Form1Tests
